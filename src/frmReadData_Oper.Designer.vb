@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Friend Class frmReadData_OPER
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Friend Class frmReadData_OPER
 #Region "Windows Form Designer generated code "
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
         MyBase.New()
