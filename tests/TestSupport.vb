@@ -1,0 +1,59 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The sample reader of stubs/, temporary readers folders, and the program run as a user starts it.
+''' The runner starts in the repository root; the built program and libscapi_ope.so stand beside
+''' this assembly.
+''' </summary>
+Friend Module TestSupport
+
+    Friend ReadOnly Output As String = AppDomain.CurrentDomain.BaseDirectory
+    Friend ReadOnly SampleReaders As String = Path.GetFullPath(Path.Combine(Output, "../../../../stubs/readers"))
+
+    ''' <summary>
+    ''' Adds a reader to a readers folder (made when missing), with a copy of the sample card or
+    ''' with no card.
+    ''' </summary>
+    Friend Function AddReader(ByVal readers As String, ByVal name As String, ByVal withCard As Boolean) As String
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(readers, name)).FullName
+        If withCard Then
+            For Each file As String In Directory.GetFiles(Path.Combine(SampleReaders, "SampleReader"))
+                IO.File.Copy(file, Path.Combine(dir, Path.GetFileName(file)))
+            Next
+        End If
+        Return dir
+    End Function
+
+    Friend Function NewReadersFolder() As String
+        Return Path.Combine(Path.GetTempPath(), "readers-" & Guid.NewGuid().ToString("N"))
+    End Function
+
+    ''' <summary>
+    ''' Runs DemoWebService.exe with the argument against the readers folder, waits for it to end,
+    ''' and returns the URL it handed to the browser, read from Mono's log, or Nothing.
+    ''' </summary>
+    Friend Function HandedOnUrl(ByVal readers As String, ByVal argument As String) As String
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Output, "DemoWebService.exe") & """ """ & argument & """") With {
+            .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}
+        start.EnvironmentVariables("SCAPI_READERS") = readers
+        start.EnvironmentVariables("MONO_LOG_LEVEL") = "debug"
+        start.EnvironmentVariables("MONO_LOG_MASK") = "io-layer-process"
+        Using program As Process = Process.Start(start)
+            ' Mono writes its log to standard output when that is not a terminal.
+            Dim errors = program.StandardError.ReadToEndAsync()
+            Dim log As String = program.StandardOutput.ReadToEnd() & errors.Result
+            Assert.True(program.WaitForExit(60000), "the program did not end")
+            Dim found As Match = Regex.Match(log, "Couldn't find executable (\S+)")
+            Return If(found.Success, found.Groups(1).Value, Nothing)
+        End Using
+    End Function
+
+    Friend Function QueryValues(ByVal url As String) As Dictionary(Of String, String)
+        Return New Uri(url).Query.TrimStart("?"c).Split("&"c).ToDictionary(
+            Function(pair) pair.Split("="c)(0), Function(pair) Uri.UnescapeDataString(pair.Split("="c)(1)))
+    End Function
+
+End Module
