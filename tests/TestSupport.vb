@@ -1,5 +1,7 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Text.RegularExpressions
+Imports DemoWebService
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -54,6 +56,48 @@ Friend Module TestSupport
     Friend Function QueryValues(ByVal url As String) As Dictionary(Of String, String)
         Return New Uri(url).Query.TrimStart("?"c).Split("&"c).ToDictionary(
             Function(pair) pair.Split("="c)(0), Function(pair) Uri.UnescapeDataString(pair.Split("="c)(1)))
+    End Function
+
+
+    ''' <summary>
+    ''' The main form that the program makes (My.Forms), shown with its Load handler taken off:
+    ''' Load reads the card and closes the form, and buttons click only on a shown form.
+    ''' </summary>
+    Friend Function ShowMainForm() As frmReadData_OPER
+        Dim form As frmReadData_OPER = DemoWebService.My.MyProject.Forms.frmReadData_OPER
+        RemoveHandler form.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), form, "frmReadData_OPER_Load"), EventHandler)
+        form.Show()
+        Return form
+    End Function
+
+    ''' <summary>
+    ''' Opens the reader and selects the MOI applet, as the start leaves them.
+    ''' </summary>
+    Friend Sub OpenCard(ByVal readers As String, ByVal reader As String)
+        Dim status As Integer
+        Environment.SetEnvironmentVariable("SCAPI_READERS", readers)
+        Assert.Equal(0S, SCAPI_COM.Open_Reader(reader, SCAPI_COM.m_card_type, status))
+        Assert.Equal(0S, SCAPI_COM.Select_Applet(SCAPI_COM.MOI_AID, status))
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action, closing the modal message box that it opens; returns the box's text.
+    ''' </summary>
+    Friend Function MessageShownBy(ByVal action As Action) As String
+        Dim text As String = Nothing
+        Using timer As New Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                        ' Mono's message box keeps its text in this field.
+                        text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+                        box.Close()
+                    Next
+                End Sub
+            timer.Start()
+            action()
+        End Using
+        Return text
     End Function
 
 End Module
