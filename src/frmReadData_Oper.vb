@@ -35,6 +35,10 @@ Friend Class frmReadData_OPER
     Private Sub cmdCloseReader_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCloseReader.Click
         Call close_reader()
     End Sub
+
+    Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
+        Me.Close()
+    End Sub
     '*  NAME : Command1_Click
     '*  FUNCTION: Get Image and Base Information from Citizen Card
     '*****************************************
@@ -160,7 +164,7 @@ Friend Class frmReadData_OPER
 
     End Sub
 
-    Private Sub ListReader()
+    Private Sub ListReader() Handles cmdListReader.Click
         Dim rn As String
         Dim pos As Object
         Dim length As Integer
@@ -240,7 +244,7 @@ Friend Class frmReadData_OPER
     '*    return:   None
     '*****************************************
 
-    Private Sub OpenReader()
+    Private Sub OpenReader() Handles cmdOpenReader.Click
         ' reader_name is whatever ListReader last assigned. GetCard_CID runs only after a
         ' successful open.
         rc = Open_Reader(reader_name, m_card_type, err_code)
@@ -259,7 +263,7 @@ Friend Class frmReadData_OPER
     '*  INPUT :	None
     '*               return:    None
     '*****************************************
-    Private Sub SelectApplet()
+    Private Sub SelectApplet() Handles cmdSelectApplet.Click
 
         Dim AppletID As String
         Dim out_name As String
@@ -278,7 +282,7 @@ Friend Class frmReadData_OPER
         End If
     End Sub
 
-    Private Sub Read()
+    Private Sub Read() Handles cmdRead.Click
         '// citizenID , อ่าน ชื่อไทย  ชื่ออังกฤษ เพศ  วันเกิด  กรณีมีบ้าน 
         '// อ่านทะเบียนบ้าน และ วันหมดอายุของบัตร
 

@@ -60,11 +60,12 @@ Friend Module TestSupport
 
 
     ''' <summary>
-    ''' The main form that the program makes (My.Forms), shown with its Load handler taken off:
-    ''' Load reads the card and closes the form, and buttons click only on a shown form.
+    ''' The main form, by default the one that the program makes (My.Forms), shown with its Load
+    ''' handler taken off: Load reads the card and closes the form, and buttons click only on a
+    ''' shown form.
     ''' </summary>
-    Friend Function ShowMainForm() As frmReadData_OPER
-        Dim form As frmReadData_OPER = DemoWebService.My.MyProject.Forms.frmReadData_OPER
+    Friend Function ShowMainForm(Optional ByVal form As frmReadData_OPER = Nothing) As frmReadData_OPER
+        If form Is Nothing Then form = DemoWebService.My.MyProject.Forms.frmReadData_OPER
         RemoveHandler form.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), form, "frmReadData_OPER_Load"), EventHandler)
         form.Show()
         Return form
