@@ -6,9 +6,8 @@ Imports DemoWebService
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The sample reader of stubs/, temporary readers folders, and the program run as a user starts it.
-''' The runner starts in the repository root; the built program and libscapi_ope.so stand beside
-''' this assembly.
+''' The sample reader of stubs/, temporary readers folders, the program run as a user starts it,
+''' and its forms in this process. The built program and libscapi_ope.so stand beside this assembly.
 ''' </summary>
 Friend Module TestSupport
 
@@ -57,7 +56,6 @@ Friend Module TestSupport
         Return New Uri(url).Query.TrimStart("?"c).Split("&"c).ToDictionary(
             Function(pair) pair.Split("="c)(0), Function(pair) Uri.UnescapeDataString(pair.Split("="c)(1)))
     End Function
-
 
     ''' <summary>
     ''' The main form, by default the one that the program makes (My.Forms), shown with its Load
