@@ -36,7 +36,7 @@ Module SCAPI_MOC
     ' FUNCTION : GetStatus_BIO
     Function GetStatus_BIO(ByVal card_type As Integer, ByRef version As String, ByRef fp1_try As Integer, ByRef fp2_try As Integer, ByRef err_code As Integer) As Short
         Dim ret As Short
-        Dim bio_version As String
+        Dim bio_version As String = Space(100)
         Dim state As Integer
         Dim return_code As Integer
 

@@ -163,11 +163,11 @@ Module SCAPI_OPE
 
 	'--------------------------------------------
     ' FUNCTION : GetMatch_Status
-    Function GetMatch_Status(ByVal card_type As Integer, ByVal req_type As Integer, ByVal req_mode As Integer, ByVal in_buf As String, ByVal in_size As Integer, ByVal out_buf As String, ByRef out_size As Integer, ByRef match_status As Integer, ByRef err_code As Integer) As Short
+    Function GetMatch_Status(ByVal card_type As Integer, ByVal req_type As Integer, ByVal req_mode As Integer, ByVal in_buf As String, ByVal in_size As Integer, ByRef out_buf As String, ByRef out_size As Integer, ByRef match_status As Integer, ByRef err_code As Integer) As Short
 
         Dim return_code As Integer
 
-        ' out_size and match_status return to the caller by reference.
+        ' out_buf, out_size and match_status return to the caller by reference.
         GetMatch_Status = GetMatchStatus(req_type, req_mode, in_buf, in_size, out_buf, out_size, match_status, return_code)
         If GetMatch_Status <> 0 Then
         Else

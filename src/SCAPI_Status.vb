@@ -106,10 +106,10 @@ Module SCAPI_STATUS
     ''' This group of service status words has no case in GetSASErrText, so these values come back
     ''' as UNKNOWN ERROR.
     ''' </summary>
-    Public Const SW_SERVICE_NOT_AVAILABLE As Short = 27377 ' =&H6A81
-    Public Const SW_SERVICE_NOT_SUPPORTED As Short = 27378 '=&H6A82
-    Public Const SW_SERVICE_NOT_ENABLED As Short = 27379    '=&H6A83, read service event info issues this value when service is not enabled
-    Public Const SW_SERVICE_NOT_AUTHENTICATED As Short = 27380 '=&H6A84, read service event info  issues this value when user is not authenticated or authentication failed 
+    Public Const SW_SERVICE_NOT_AVAILABLE As Short = 27265 ' =&H6A81
+    Public Const SW_SERVICE_NOT_SUPPORTED As Short = 27266 '=&H6A82
+    Public Const SW_SERVICE_NOT_ENABLED As Short = 27267    '=&H6A83, read service event info issues this value when service is not enabled
+    Public Const SW_SERVICE_NOT_AUTHENTICATED As Short = 27268 '=&H6A84, read service event info  issues this value when user is not authenticated or authentication failed 
 
     ' SAS status code
 

@@ -74,6 +74,7 @@ Module SCAPI_UTILS
         len1 = Len(StrIn)
         j = 1
         len2 = len1 / 2
+        BinOut = ""
 
         For i = 0 To len2 - 1
             wky = Mid(StrIn, j, 1)
@@ -85,7 +86,7 @@ Module SCAPI_UTILS
             j = j + 1
 
             newbyte = CShort(val0 * 16 + val1)
-            BinOut = CByte(newbyte)
+            BinOut = BinOut & Chr(newbyte)
         Next
     End Sub
     ''' <summary>
@@ -145,16 +146,15 @@ Module SCAPI_UTILS
 
         For i = 1 To pin_len
             temp = CShort(Asc(Mid(pin, i, 1)))
-            newval1 = CShort(temp / 10)
+            newval1 = CShort(temp \ 10)
             newval2 = CShort(temp Mod 10)
 
             pin2 = pin2 & CStr(newval1 * 10) & CStr(newval2 * 10)
             pin2_len = pin2_len + 2
-            i = i + 1
         Next
     End Sub
     ''' <summary>
-    ''' Hex is not padded here, so a code below &amp;H10 adds one digit (Tab gives "9"). Appends to
+    ''' Two hex digits per character, so a code below &amp;H10 is padded (Tab gives "09"). Appends to
     ''' whatever HexOut already holds.
     ''' </summary>
     Sub StrToHexStr(ByRef StrIn As String, ByRef HexOut As String)
@@ -165,7 +165,7 @@ Module SCAPI_UTILS
         For i = 1 To Len(StrIn)
             wky = Mid(StrIn, i, 1)
             val = CShort(Asc(wky))
-            HexOut = HexOut & Hex(val)
+            HexOut = HexOut & Right("0" & Hex(val), 2)
         Next
     End Sub
 
