@@ -29,7 +29,7 @@ Friend Class frmReadData_OPER
     Public Citizenid, Th_Prefix, Th_Firstname, Th_Lastname, En_Prefix, En_Firstname, En_Lastname, Sex, Birthday As String
     Public addrHouseNo, addrTambol, addrAmphur, addrProvince, addrVillageNo, Issue, Expire As String
     Public addrLane, addrRoad, Moo, Trok, HomeID As String
-    Public RedirectURL As String = "http://203.0.113.10/FarmerReadCard"
+    Public RedirectURL As String = My.Settings.RedirectURL
 
 
     Private Sub cmdCloseReader_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCloseReader.Click
@@ -55,22 +55,25 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub frmReadData_OPER_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        ' The first command-line argument replaces the default RedirectURL. With no argument the
-        ' index throws before any reader call is made.
-        RedirectURL = My.Application.CommandLineArgs(0)
+        ' The first command-line argument, when there is one, replaces the RedirectURL setting.
+        If My.Application.CommandLineArgs.Count > 0 Then RedirectURL = My.Application.CommandLineArgs(0)
 
 
         frmCurrent = Me
 
         ' Order matters. ListReader sets reader_name for OpenReader. OpenReader sets m_card_type
         ' for Read_Data and, through GetCard_CID, selects a different applet. SelectApplet must
-        ' therefore run afterwards to switch back before Read. Each step only reports its own
-        ' error, and the next step still runs.
-        ListReader()
-        OpenReader()
-        SelectApplet()
-        Read()
-        close_reader()
+        ' therefore run afterwards to switch back before Read. A step that fails reports its error
+        ' and the later steps are skipped, so the form stays open with the log. The reader is
+        ' closed whatever happens.
+        Try
+            ListReader()
+            If rc = 0 Then OpenReader()
+            If rc = 0 Then SelectApplet()
+            If rc = 0 Then Read()
+        Finally
+            close_reader()
+        End Try
     End Sub
 
 

@@ -1,3 +1,6 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+
 ''' <summary>
 ''' The start job as a user starts it: the program run as a process against the stand-in reader.
 ''' </summary>
@@ -29,14 +32,30 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub AReaderWithNoCardGivesEmptyValues()
+    Public Sub WithoutAnArgumentTheRedirectUrlSettingIsOpened()
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        File.Copy(Path.Combine(Output, "DemoWebService.exe"), Path.Combine(folder, "DemoWebService.exe"))
+        Dim config As String = File.ReadAllText(Path.Combine(Output, "DemoWebService.exe.config"))
+        File.WriteAllText(Path.Combine(folder, "DemoWebService.exe.config"), Regex.Replace(config, "<value>.*</value>", "<value>" & Url & "</value>"))
+
+        Assert.StartsWith(Url & "?id=1234567890121&", HandedOnUrl(SampleReaders, Nothing, folder))
+    End Sub
+
+    <Fact>
+    Public Sub AReaderWithNoCardStopsAtTheErrorWithTheFormOpen()
         Dim readers As String = NewReadersFolder()
         AddReader(readers, "Reader", False)
+        Environment.SetEnvironmentVariable("SCAPI_READERS", readers)
+        Dim log As TextBox = DemoWebService.My.MyProject.Forms.frmReadData_OPER.txtOut
+        log.Text = ""
+        Dim main As New frmReadData_OPER()
 
-        Dim values = QueryValues(HandedOnUrl(readers, Url))
+        main.Show()
 
-        Assert.Equal(21, values.Count)
-        Assert.All(values.Values, Sub(value) Assert.Equal("", value))
+        Assert.Equal(vbNewLine & "<-LIST READER->" & vbNewLine & "  1:[Reader]" & vbNewLine & "..SUCCESS.." & vbNewLine & "Open_Reader : SCAPI error : NO CARD PRESENT" & vbNewLine & vbNewLine & "<-CLOSE READER->" & vbNewLine, log.Text)
+        Assert.Equal("", main.txtData1.Text)
+        Assert.True(main.Visible)
+        main.Close()
     End Sub
 
     <Fact>

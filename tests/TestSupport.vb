@@ -33,13 +33,15 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>
-    ''' Runs DemoWebService.exe with the argument against the readers folder, waits for it to end,
-    ''' and returns the URL it handed to the browser, read from Mono's log, or Nothing.
+    ''' Runs DemoWebService.exe of the folder with the argument (none when Nothing) against the
+    ''' readers folder, waits for it to end, and returns the URL it handed to the browser, read from
+    ''' Mono's log, or Nothing. libscapi_ope.so is loaded from the tests' output folder.
     ''' </summary>
-    Friend Function HandedOnUrl(ByVal readers As String, ByVal argument As String) As String
-        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(Output, "DemoWebService.exe") & """ """ & argument & """") With {
+    Friend Function HandedOnUrl(ByVal readers As String, ByVal argument As String, Optional ByVal folder As String = Nothing) As String
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(If(folder, Output), "DemoWebService.exe") & """" & If(argument Is Nothing, "", " """ & argument & """")) With {
             .UseShellExecute = False, .RedirectStandardError = True, .RedirectStandardOutput = True}
         start.EnvironmentVariables("SCAPI_READERS") = readers
+        start.EnvironmentVariables("LD_LIBRARY_PATH") = Output
         start.EnvironmentVariables("MONO_LOG_LEVEL") = "debug"
         start.EnvironmentVariables("MONO_LOG_MASK") = "io-layer-process"
         Using program As Process = Process.Start(start)

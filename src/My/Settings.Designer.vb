@@ -43,6 +43,14 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://203.0.113.10/FarmerReadCard")>  _
+        Public ReadOnly Property RedirectURL() As String
+            Get
+                Return CType(Me("RedirectURL"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
