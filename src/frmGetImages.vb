@@ -49,14 +49,14 @@ Friend Class frmGetImages
 		card_holder_name = Space(size_name)
 		r_size_name = SCAPI_OPE.Read_Data(SCAPI_COM.m_card_type, 0, 5657, size_name, card_holder_name, iSize)
 		
-		If iRet <> 0 Then
+		If r_size_name <> 0 Then
 			Lb_Bp1.Text = ""
 		End If
 		
 		System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
 		
 		' The 14 characters are shown as the first 4, next 2 and last 8, joined by dashes.
-		Lb_Bp1.Text = Mid(card_holder_name, 1, 4) & "-" & Mid(card_holder_name, 5, 2) & "-" & Mid(card_holder_name, 7, 8)
+		If r_size_name = 0 Then Lb_Bp1.Text = Mid(card_holder_name, 1, 4) & "-" & Mid(card_holder_name, 5, 2) & "-" & Mid(card_holder_name, 7, 8)
 		
 		test_data = Mid(strData, 1, 5120)
 		' The first two characters hold the image length, high byte first; for example, characters

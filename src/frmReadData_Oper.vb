@@ -98,6 +98,7 @@ Friend Class frmReadData_OPER
 
         If rc <> 0 Then
             MessageBox.Show("ไม่พบโคร้งสร้าง กรุณาอัพเดทข้อมูล")
+            Exit Sub
         End If
 
         Dim intOffset As Integer
@@ -118,6 +119,7 @@ Friend Class frmReadData_OPER
         rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
 
         If rc <> 0 Then
+            Exit Sub
         End If
 
         ' Fixed layout: characters 4–14 hold HID (11), 15–174 the address (160), 175–178 the year,
@@ -460,14 +462,14 @@ Friend Class frmReadData_OPER
             ' Split without RemoveEmptyEntries keeps empty fields, so each address part stays at a
             ' fixed index. At least 8 fields are required.
             strAddr = strData.Split(New [Char]() {"#"c})
-            addrHouseNo = CStr(IIf(strAddr(0) >= "", Trim(strAddr(0)), "-"))
-            Moo = CStr(IIf(strAddr(1) >= "", Trim(strAddr(1)), "-"))
-            Trok = CStr(IIf(strAddr(2) >= "", Trim(strAddr(2)), "-"))
-            addrLane = CStr(IIf(strAddr(3) >= "", Trim(strAddr(3)), "-"))
-            addrRoad = CStr(IIf(strAddr(4) >= "", Trim(strAddr(4)), "-"))
-            addrTambol = CStr(IIf(strAddr(5) >= "", Trim(strAddr(5)), "-"))
-            addrAmphur = CStr(IIf(strAddr(6) >= "", Trim(strAddr(6)), "-"))
-            addrProvince = CStr(IIf(strAddr(7) >= "", Trim(strAddr(7)), "-"))
+            addrHouseNo = CStr(IIf(strAddr(0) <> "", Trim(strAddr(0)), "-"))
+            Moo = CStr(IIf(strAddr(1) <> "", Trim(strAddr(1)), "-"))
+            Trok = CStr(IIf(strAddr(2) <> "", Trim(strAddr(2)), "-"))
+            addrLane = CStr(IIf(strAddr(3) <> "", Trim(strAddr(3)), "-"))
+            addrRoad = CStr(IIf(strAddr(4) <> "", Trim(strAddr(4)), "-"))
+            addrTambol = CStr(IIf(strAddr(5) <> "", Trim(strAddr(5)), "-"))
+            addrAmphur = CStr(IIf(strAddr(6) <> "", Trim(strAddr(6)), "-"))
+            addrProvince = CStr(IIf(strAddr(7) <> "", Trim(strAddr(7)), "-"))
         End If
     End Sub
 
