@@ -2,10 +2,10 @@ Public Class AddressNow
     Public Function setData() As Boolean
         Dim AID As String = "A000000054480005"
         Dim rcvLen As Integer
-        Dim hdl As Integer
+        Dim err_code As Integer
         Dim rBuf As String
 
-        Dim ret As Short = SCAPI_COM.Select_Applet(Trim(AID), hdl)
+        Dim ret As Short = SCAPI_COM.Select_Applet(Trim(AID), err_code)
         If ret <> 0 Then
             MessageBox.Show("ไม่พบโคร้งสร้าง กรุณาอัพเดทข้อมูล")
             Return False
@@ -19,7 +19,7 @@ Public Class AddressNow
         ' The buffer must hold all 183 characters, since the date is read up to index 182.
         rBuf = StrDup(rcvLen, Chr(0))
 
-        ret = SCAPI_OPE.Read_Data(SCAPI_COM.m_card_type, &H0, &H0, rcvLen, rBuf, hdl)
+        ret = SCAPI_OPE.Read_Data(SCAPI_COM.m_card_type, &H0, &H0, rcvLen, rBuf, err_code)
         If (ret <> 0) Then Return False
 
         ' The second index counts the first dash, so "12345678901" becomes "1234-567890-1".

@@ -151,7 +151,7 @@ Module SCAPI_COM
         perso = New String(" ", 1000)
         pre_perso = New String(" ", 1000)
 
-        ret = GetCardInfo(card_sn, chip, os, perso, pre_perso, return_code)
+        ret = GetCardInfo(card_sn, chip, os, pre_perso, perso, return_code)
         If ret <> 0 Then
             GoTo Open_Reader_Err
         End If

@@ -11,25 +11,25 @@ Friend Class frmGetImages
 		m_bno = 0
 		
 		'-- read the first block of data
-		Dim iFuncno As Integer
+		Dim iOffset As Integer
 		Dim strData As String
-		Dim iSize As Integer
+		Dim iStatus As Integer
 		Dim iRet As Short
 		Dim iMaxAPDU As Integer
 		Dim test_data As String
 		
 		
-		iFuncno = 377
+		iOffset = 377
 		
 		
 		iMaxAPDU = 5120 'Setup maximum size of APDU with the card
 		strData = Space(iMaxAPDU)
 		
-		iRet = SCAPI_OPE.Read_Data(SCAPI_COM.m_card_type, m_bno, iFuncno, iMaxAPDU, strData, iSize)
+		iRet = SCAPI_OPE.Read_Data(SCAPI_COM.m_card_type, m_bno, iOffset, iMaxAPDU, strData, iStatus)
 		
 		System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
 		If iRet <> 0 Then
-			Call SCAPI_STATUS.error_msg("Read_Data", iRet, iSize)
+			Call SCAPI_STATUS.error_msg("Read_Data", iRet, iStatus)
 			Exit Sub
 		End If
 		
@@ -47,7 +47,7 @@ Friend Class frmGetImages
 		'Parse card holder name
 		size_name = 14
 		card_holder_name = Space(size_name)
-		r_size_name = SCAPI_OPE.Read_Data(SCAPI_COM.m_card_type, 0, 5657, size_name, card_holder_name, iSize)
+		r_size_name = SCAPI_OPE.Read_Data(SCAPI_COM.m_card_type, 0, 5657, size_name, card_holder_name, iStatus)
 		
 		If r_size_name <> 0 Then
 			Lb_Bp1.Text = ""

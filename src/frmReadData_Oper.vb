@@ -101,22 +101,22 @@ Friend Class frmReadData_OPER
             Exit Sub
         End If
 
-        Dim intOffset As Integer
-        Dim intDataBlocksize As Integer
         Dim intBlockID As Integer
+        Dim intDataBlocksize As Integer
+        Dim intOffset As Integer
 
 
         Dim strData As String
 
-        intOffset = 0
         intBlockID = 0
+        intOffset = 0
         intDataBlocksize = 183
 
         ' The buffer is exactly 183 characters. The last field read, the day at 181 plus 2, ends
         ' at 183.
         strData = New String(Chr(0), intDataBlocksize)
 
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
 
         If rc <> 0 Then
             Exit Sub
@@ -209,19 +209,19 @@ Friend Class frmReadData_OPER
 
     Sub GetCard_CID()
         Dim pid As String
-        Dim intOffset As Integer = 0
-        Dim intDataBlocksize As Integer = 0
         Dim intBlockID As Integer = 0
+        Dim intDataBlocksize As Integer = 0
+        Dim intOffset As Integer = 0
 
         Dim AppletID As String
-        Dim strSAM As String = Space(20)
+        Dim strChip As String = Space(20)
         Dim strSerialNo As String = Space(20)
-        Dim strSDMA As String = Space(20)
-        Dim strTemp As String = Space(20)
+        Dim strOS As String = Space(20)
+        Dim strPerso As String = Space(20)
 
         Dim strData As String
         Dim strCitizenID As String
-        Dim strCardExpire As String = Space(20)
+        Dim strPrePerso As String = Space(20)
 
         AppletID = "A000000084060002"
         rc = Select_Applet(Trim(AppletID), err_code)
@@ -232,7 +232,7 @@ Friend Class frmReadData_OPER
             Exit Sub
         End If
 
-        rc = GetCardInfo(strSerialNo, strSAM, strSDMA, strCardExpire, strTemp, status)
+        rc = GetCardInfo(strSerialNo, strChip, strOS, strPrePerso, strPerso, status)
 
         If rc <> 0 Then
             error_text("Open_Reader", rc, err_code)
@@ -306,7 +306,7 @@ Friend Class frmReadData_OPER
 
         ' The page opens before the form closes. A failed read leaves its field Nothing, and it is
         ' sent as an empty value.
-        OpebWeb()
+        OpenWeb()
         Me.Close()
 
     End Sub
@@ -317,14 +317,14 @@ Friend Class frmReadData_OPER
     ''' the unused spaces.
     ''' </summary>
     Private Sub ReadCitizenid()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 4
+        Dim intOffset As Integer = 4
         Dim strData As String
 
         intDataBlocksize = 13
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -335,15 +335,15 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub ReadNamethai()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 17
+        Dim intOffset As Integer = 17
         Dim strData As String
         Dim strNamethai As String()
 
         intDataBlocksize = 100
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -360,15 +360,15 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub ReadNameEn()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 117
+        Dim intOffset As Integer = 117
         Dim strData As String
         Dim strNameEn As String()
 
         intDataBlocksize = 100
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -382,14 +382,14 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub ReadSex()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 225
+        Dim intOffset As Integer = 225
         Dim strData As String
 
         intDataBlocksize = 1
         strData = Space(intDataBlocksize)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -406,14 +406,14 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub ReadBirthday()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 217
+        Dim intOffset As Integer = 217
         Dim strData As String
 
         intDataBlocksize = 8
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -427,14 +427,14 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub ReadHomeID()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 226
+        Dim intOffset As Integer = 226
         Dim strData As String
 
         intDataBlocksize = 11
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -445,15 +445,15 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub ReadAddress()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 5497
+        Dim intOffset As Integer = 5497
         Dim strData As String
         Dim strAddr As String()
 
         intDataBlocksize = 160
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -475,14 +475,14 @@ Friend Class frmReadData_OPER
 
 
     Private Sub ReadIssue()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 359
+        Dim intOffset As Integer = 359
         Dim strData As String
 
         intDataBlocksize = 8
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -493,14 +493,14 @@ Friend Class frmReadData_OPER
     End Sub
 
     Private Sub ReadExpire()
-        Dim intOffset As Integer = 0
+        Dim intBlockID As Integer = 0
         Dim intDataBlocksize As Integer
-        Dim intBlockID As Integer = 367
+        Dim intOffset As Integer = 367
         Dim strData As String
 
         intDataBlocksize = 8
         strData = Space(intDataBlocksize + 16)
-        rc = Read_Data(m_card_type, intOffset, intBlockID, intDataBlocksize, strData, err_code)
+        rc = Read_Data(m_card_type, intBlockID, intOffset, intDataBlocksize, strData, err_code)
         If rc <> 0 Then
             error_text("  Read_Data()", rc, err_code)
             Exit Sub
@@ -511,7 +511,7 @@ Friend Class frmReadData_OPER
     End Sub
 
 
-    Public Sub OpebWeb()
+    Public Sub OpenWeb()
         Dim target As Uri = Nothing
         ' Only absolute http or https URLs are launched. Any other argument returns without
         ' starting a process, so Process.Start never receives a file path or another scheme.
