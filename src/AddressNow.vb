@@ -1,11 +1,10 @@
 Public Class AddressNow
     Public Function setData() As Boolean
-        Dim AID As String = "A000000054480005"
         Dim rcvLen As Integer
         Dim err_code As Integer
         Dim rBuf As String
 
-        Dim ret As Short = SCAPI_COM.Select_Applet(Trim(AID), err_code)
+        Dim ret As Short = SCAPI_COM.Select_Applet(SCAPI_COM.MOI5_AID, err_code)
         If ret <> 0 Then
             MessageBox.Show("ไม่พบโคร้งสร้าง กรุณาอัพเดทข้อมูล")
             Return False

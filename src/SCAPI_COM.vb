@@ -140,7 +140,6 @@ Module SCAPI_COM
             GoTo Open_Reader_Err
         End If
 
-        m_atr = Space(atr_size * 2 + 1)
         ' Trim drops the space padding the library left unused.
         m_atr = Trim(atr)
 
@@ -235,9 +234,7 @@ Open_Reader_Err:
 	' Purpose              : Close the connection to the PC/SC Smart card Reader
     Sub close_reader()
 
-        Dim str As String = ("<-CLOSE READER->")
-
-        SCAPI_UTILS.OutPutLine1(str)
+        SCAPI_UTILS.OutPutLine1("<-CLOSE READER->")
 
         ' The result of CloseReader is discarded, so close_reader reports nothing to its caller.
         CloseReader()

@@ -102,12 +102,10 @@ Module SCAPI_UTILS
         Dim len1 As Short
         Dim len2 As Short
         Dim newbyte As Short
-        Dim ByteOut() As Object
 
         len1 = Len(StrIn)
         j = 1
         len2 = len1 / 2
-        ReDim ByteOut(len2)
 
         For i = 0 To len2 - 1
             wky = Mid(StrIn, j, 1)

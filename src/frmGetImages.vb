@@ -16,7 +16,6 @@ Friend Class frmGetImages
 		Dim iStatus As Integer
 		Dim iRet As Short
 		Dim iMaxAPDU As Integer
-		Dim test_data As String
 		
 		
 		iOffset = 377
@@ -39,7 +38,6 @@ Friend Class frmGetImages
 		Dim r_size_name As Short
 		Dim k_data As String
 		Dim m_size As Integer
-		Dim Tam_data As String
 		Dim iFileNo As Integer
 		
 		
@@ -58,14 +56,12 @@ Friend Class frmGetImages
 		' The 14 characters are shown as the first 4, next 2 and last 8, joined by dashes.
 		If r_size_name = 0 Then Lb_Bp1.Text = Mid(card_holder_name, 1, 4) & "-" & Mid(card_holder_name, 5, 2) & "-" & Mid(card_holder_name, 7, 8)
 		
-		test_data = Mid(strData, 1, 5120)
 		' The first two characters hold the image length, high byte first; for example, characters
 		' 1 and 44 give 1 * 256 + 44 = 300 bytes.
-		m_size = Asc(Mid(Trim(test_data), 1, 1)) * 256 + Asc(Mid(Trim(test_data), 2, 1))
+		m_size = Asc(Mid(Trim(strData), 1, 1)) * 256 + Asc(Mid(Trim(strData), 2, 1))
 		
-		k_data = Space(m_size)
 		' The image bytes start at character 3, right after the two length characters.
-		k_data = Mid(test_data, 3, m_size)
+		k_data = Mid(strData, 3, m_size)
 		
 		'Save file image
 		iFileNo = FreeFile()

@@ -89,12 +89,10 @@ Friend Class frmReadData_OPER
     End Sub
 
     Public Sub setData()
-        Dim AppletID As String
         Dim rc As Short
         Dim err_code As Integer
 
-        AppletID = "A000000054480005"
-        rc = Select_Applet(Trim(AppletID), err_code)
+        rc = Select_Applet(MOI5_AID, err_code)
 
         If rc <> 0 Then
             MessageBox.Show("ไม่พบโคร้งสร้าง กรุณาอัพเดทข้อมูล")
@@ -208,23 +206,13 @@ Friend Class frmReadData_OPER
     End Sub
 
     Sub GetCard_CID()
-        Dim pid As String
-        Dim intBlockID As Integer = 0
-        Dim intDataBlocksize As Integer = 0
-        Dim intOffset As Integer = 0
-
-        Dim AppletID As String
         Dim strChip As String = Space(20)
         Dim strSerialNo As String = Space(20)
         Dim strOS As String = Space(20)
         Dim strPerso As String = Space(20)
-
-        Dim strData As String
-        Dim strCitizenID As String
         Dim strPrePerso As String = Space(20)
 
-        AppletID = "A000000084060002"
-        rc = Select_Applet(Trim(AppletID), err_code)
+        rc = Select_Applet(ADM_AID, err_code)
 
 
         If rc <> 0 Then
@@ -270,14 +258,7 @@ Friend Class frmReadData_OPER
     '*****************************************
     Private Sub SelectApplet() Handles cmdSelectApplet.Click
 
-        Dim AppletID As String
-        Dim out_name As String
-        out_name = Space(100)
-        AppletID = Space(40)
-
-        AppletID = "A000000054480001"
-        out_name = "MOI"
-        rc = Select_Applet(Trim(AppletID), err_code)
+        rc = Select_Applet(MOI_AID, err_code)
 
         If rc <> 0 Then
             error_text("  Select_Applet", rc, err_code)
