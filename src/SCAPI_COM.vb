@@ -187,37 +187,37 @@ Open_Reader_Err:
 	' FUNCTION : cardtype
     Function cardType(ByVal card_type As Integer) As String
         Select Case card_type
-            Case 21
+            Case CARD_JCOP_20
                 Return ("JCOP 20")
 
                 ' Gemplus GXP 64k PROR3 
-            Case 22
+            Case CARD_GXP_PROR3
                 Return ("Gemplus Pro R3")
 
                 ' ST Microelectronics DP66 64k Plus
-            Case 23
+            Case CARD_ST_DP66_A
                 Return ("ST DP66 (Not Pre-perso)")
 
                 ' ST Microelectronics DP66 64k Plus
-            Case 24
+            Case CARD_ST_DP66_B
                 Return ("ST DP66")
 
                 ' JCOP 31
-            Case 26
+            Case CARD_JCOP_31_26
                 Return ("JCOP 31")
 
                 ' JCOP 31
-            Case 27
+            Case CARD_JCOP_31_27
                 Return ("JCOP 31")
 
-            Case 28
+            Case CARD_KONA26CC
                 Return ("KONA26CC")
 
-            Case 29
+            Case CARD_JCOP241R3
                 Return ("JCOP241R3")
 
                 ' /* 30: JTOPV2 */
-            Case 30
+            Case CARD_JTOP20IDv2
                 Return ("JTOP20IDv2")
 
             Case Else
