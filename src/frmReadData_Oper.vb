@@ -169,7 +169,7 @@ Friend Class frmReadData_OPER
 
     Private Sub ListReader() Handles cmdListReader.Click
         Dim rn As String
-        Dim pos As Object
+        Dim pos As Integer
         Dim length As Integer
         Dim nameLength As Short
         Dim i As Short
