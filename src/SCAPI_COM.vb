@@ -96,11 +96,6 @@ Module SCAPI_COM
         ' The library fills reader_list in place, so the caller must pass a string long enough for
         ' all the reader names.
         List_Reader = ListReader(reader_list, return_code)
-        If List_Reader <> 0 Then
-
-        Else
-
-        End If
         err_code = return_code
     End Function
 
@@ -177,9 +172,6 @@ Open_Reader_Err:
 
         ' Only the first element is passed, by reference, with aid_size as the count.
         Select_Applet = SelectApplet(aid_byte(0), aid_size, return_code)
-        If Select_Applet <> 0 Then
-        Else
-        End If
         err_code = return_code
     End Function
 

@@ -44,9 +44,6 @@ Module SCAPI_MOC
         ' pass a string already long enough to hold it.
         ret = GetStatusBio(version, bio_version, state, fp1_try, fp2_try, return_code)
 
-        If ret <> 0 Then
-        Else
-        End If
 
         err_code = return_code
         Return ret
@@ -61,9 +58,6 @@ Module SCAPI_MOC
 
         SetRequired_FP = SetRequiredFP(fp_opt, share_data, return_code)
 
-        If SetRequired_FP <> 0 Then
-        Else
-        End If
 
         err_code = return_code
     End Function

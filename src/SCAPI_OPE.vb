@@ -98,9 +98,6 @@ Module SCAPI_OPE
         ' The library writes version and laser_number in place, so the caller must pass strings
         ' already long enough to hold them.
         GetInfo_ADM = GetInfoADM(version, state, authorize, laser_number, return_code)
-        If GetInfo_ADM <> 0 Then
-        Else
-        End If
         err_code = return_code
     End Function
 
@@ -108,9 +105,6 @@ Module SCAPI_OPE
         Dim return_code As Integer
 
         GetInfo_ACM = GetInfoACM(version, auth_status, return_code)
-        If GetInfo_ACM <> 0 Then
-        Else
-        End If
         err_code = return_code
     End Function
 
@@ -121,9 +115,6 @@ Module SCAPI_OPE
 
         ' Here share_data is a String, unlike the Integer share_data taken by Verify_PIN.
         GetInfo_Template = GetInfoTemplate(version, state, share_data, return_code)
-        If GetInfo_Template <> 0 Then
-        Else
-        End If
         err_code = return_code
 
     End Function
@@ -140,7 +131,6 @@ Module SCAPI_OPE
         ' value stays as it was.
         If Verify_PIN <> 0 Then
             try_remain = tmp_try
-        Else
         End If
         err_code = return_code
 
@@ -154,9 +144,6 @@ Module SCAPI_OPE
         ' The library writes into dataBuf in place, so the caller must pass a string long enough
         ' for the data requested.
         Read_Data = ReadData(block_id, offset, data_size, dataBuf, return_code)
-        If Read_Data <> 0 Then
-        Else
-        End If
         err_code = return_code
     End Function
 
@@ -169,9 +156,6 @@ Module SCAPI_OPE
 
         ' out_buf, out_size and match_status return to the caller by reference.
         GetMatch_Status = GetMatchStatus(req_type, req_mode, in_buf, in_size, out_buf, out_size, match_status, return_code)
-        If GetMatch_Status <> 0 Then
-        Else
-        End If
         err_code = return_code
 
     End Function
@@ -182,9 +166,6 @@ Module SCAPI_OPE
         Dim return_code As Integer
 
         Switch_Authorize = SwitchAuthorize(return_code)
-        If Switch_Authorize <> 0 Then
-        Else
-        End If
         err_code = return_code
 
     End Function

@@ -225,8 +225,6 @@ Friend Class frmReadData_OPER
         If rc <> 0 Then
             error_text("Open_Reader", rc, err_code)
             Exit Sub
-        Else
-
         End If
 
     End Sub
@@ -263,8 +261,6 @@ Friend Class frmReadData_OPER
         If rc <> 0 Then
             error_text("  Select_Applet", rc, err_code)
             Exit Sub
-        Else
-
         End If
     End Sub
 
