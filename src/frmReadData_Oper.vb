@@ -19,12 +19,6 @@ Friend Class frmReadData_OPER
     Private AddressNew As String
     Private HID As String
     Private DateNow As String
-    '*  NAME : cmdCloseReader_Click
-    '*  FUNCTION: Call DLL to Close Reader and Handle Error
-    '*  INPUT :	None
-
-    '*               return:    None
-    '*****************************************
 
     Public Citizenid, Th_Prefix, Th_Firstname, Th_Lastname, En_Prefix, En_Firstname, En_Lastname, Sex, Birthday As String
     Public addrHouseNo, addrTambol, addrAmphur, addrProvince, addrVillageNo, Issue, Expire As String
@@ -32,6 +26,12 @@ Friend Class frmReadData_OPER
     Public RedirectURL As String = My.Settings.RedirectURL
 
 
+    '*  NAME : cmdCloseReader_Click
+    '*  FUNCTION: Call DLL to Close Reader and Handle Error
+    '*  INPUT :	None
+
+    '*               return:    None
+    '*****************************************
     Private Sub cmdCloseReader_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCloseReader.Click
         Call close_reader()
     End Sub
