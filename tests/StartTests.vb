@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' The start job as a user starts it: the program run as a process against the stand-in reader.
+''' The start as a user starts it: the program run as a process against the stand-in reader.
 ''' </summary>
 Public Class StartTests
 
