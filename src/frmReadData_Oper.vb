@@ -99,15 +99,15 @@ Friend Class frmReadData_OPER
             Exit Sub
         End If
 
-        Dim intBlockID As Integer
-        Dim intDataBlocksize As Integer
         Dim intOffset As Integer
+        Dim intDataBlocksize As Integer
+        Dim intBlockID As Integer
 
 
         Dim strData As String
 
-        intBlockID = 0
         intOffset = 0
+        intBlockID = 0
         intDataBlocksize = 183
 
         ' The buffer is exactly 183 characters. The last field read, the day at 181 plus 2, ends
