@@ -44,7 +44,6 @@ Module SCAPI_MOC
         ' pass a string already long enough to hold it.
         ret = GetStatusBio(version, bio_version, state, fp1_try, fp2_try, return_code)
 
-
         err_code = return_code
         Return ret
 
@@ -57,7 +56,6 @@ Module SCAPI_MOC
         Dim return_code As Integer
 
         SetRequired_FP = SetRequiredFP(fp_opt, share_data, return_code)
-
 
         err_code = return_code
     End Function
